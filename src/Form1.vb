@@ -122,6 +122,9 @@ Public Class Form1
     Const PROGRESS_MAX_AUTO As Integer = 54
     Const PROGRESS_MAX_CHANGE As Integer = 100
 
+    ' ACK (06h), the balance's answer to a write.
+    Const vbAck As String = Chr(6)
+
 #End Region
 
 #Region " Form Autoload "
@@ -1279,8 +1282,8 @@ Public Class Form1
     Private Sub Delay(ByVal D As Double)
         ' Today.ToOADate*86400 plus Timer gives seconds counted from day zero, so the target still
         ' lies ahead when the wait crosses midnight.
-        Dim sd As Double = Today.ToOADate * 86400 + Timer + D
-        Do While sd > Today.ToOADate * 86400 + Timer()
+        Dim sd As Double = Today.ToOADate * 86400 + DateAndTime.Timer + D
+        Do While sd > Today.ToOADate * 86400 + DateAndTime.Timer()
             ' DoEvents runs queued UI events, clicks included, during the wait. That is why
             ' StartRoutine_Start disables the controls.
             System.Windows.Forms.Application.DoEvents()
