@@ -11,6 +11,14 @@ Public Class FunctionTests
         Return form.TabControl1.TabPages.Cast(Of TabPage)().SelectMany(Function(page) page.Controls.OfType(Of ComboBox)()).ToArray()
     End Function
 
+    ' Moves every combo to its next value and returns the values chosen.
+    Private Shared Function Advance(ByVal form As Form1) As Integer()
+        For Each combo In Combos(form)
+            combo.SelectedIndex = (combo.SelectedIndex + 1) Mod combo.Items.Count
+        Next
+        Return Combos(form).Select(Function(combo) combo.SelectedIndex).ToArray()
+    End Function
+
     <Fact>
     Public Sub Start_ShowsModelIdAndOnePagePerCategory()
         Run(Sub(form)
@@ -35,11 +43,8 @@ Public Class FunctionTests
     Public Sub Change_WritesIdAndEveryValue()
         Run(Sub(form)
                 Start(form)
-                Dim wanted = Combos(form).Select(Function(combo) (combo.SelectedIndex + 1) Mod combo.Items.Count).ToArray()
+                Dim wanted = Advance(form)
                 Dim id As String = "ID" & (Date.Now.Ticks Mod 1000000)
-                For i = 0 To wanted.Length - 1
-                    Combos(form)(i).SelectedIndex = wanted(i)
-                Next
                 form.TextBox_ID.Text = id
                 form.Button_Change.PerformClick()
                 Assert.Equal({"Click 'OK' to change function.", "Successfully completed."}, Shown)
@@ -54,7 +59,7 @@ Public Class FunctionTests
         Run(Sub(form)
                 Start(form)
                 Dim read = Combos(form).Select(Function(combo) combo.SelectedIndex).ToArray()
-                Combos(form)(0).SelectedIndex = (read(0) + 1) Mod 5
+                Advance(form)
                 Reply = DialogResult.Cancel
                 form.Button_Change.PerformClick()
                 Assert.Equal({"Click 'OK' to change function."}, Shown)
@@ -69,9 +74,7 @@ Public Class FunctionTests
                 Start(form)
                 Dim read = Combos(form).Select(Function(combo) combo.SelectedIndex).ToArray()
                 Dim id As String = form.TextBox_ID.Text
-                For Each combo In Combos(form)
-                    combo.SelectedIndex = (combo.SelectedIndex + 1) Mod combo.Items.Count
-                Next
+                Advance(form)
                 form.TextBox_ID.Text = "OTHER"
                 form.Button_Undo.PerformClick()
                 Assert.Equal({"Click 'OK' to undo."}, Shown)
