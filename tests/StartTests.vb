@@ -2,15 +2,15 @@
 Public Class StartTests
 
     <Fact>
-    Public Sub Start_ListsPortsAndLoadsSavedFraming()
+    Public Sub Start_ListsPortsAndLoadsSavedPortAndFraming()
         Run(Sub(form)
-                Assert.Equal({"COM1  Communications Port ", "COM2  Communications Port "}, form.ComboBox_Com.Items.Cast(Of String)())
-                Assert.Equal(0, form.ComboBox_Com.SelectedIndex)
+                Assert.Equal({"COM1  Communications Port", "COM2  Communications Port"}, form.ComboBox_Com.Items.Cast(Of String)())
+                Assert.Equal(1, form.ComboBox_Com.SelectedIndex)
                 Dim checks = {form.BPS_600, form.BPS_1200, form.BPS_2400, form.BPS_4800, form.BPS_9600, form.BPS_19200,
                               form.LENGTH_7, form.LENGTH_8, form.PARITY_EVEN, form.PARITY_ODD, form.PARITY_NONE}
                 Assert.Equal({"9600", "8", "None"}, checks.Where(Function(item) item.Checked).Select(Function(item) item.Text))
                 Assert.True(form.Timer_Blink.Enabled)
-            End Sub, 9600, 8, 0)
+            End Sub, 9600, 8, 0, "COM2  Communications Port")
     End Sub
 
     <Fact>

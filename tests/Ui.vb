@@ -35,14 +35,15 @@ Friend Module Ui
     End Sub
 
     ' Runs test on the UI thread with a new Form1, shown as the program shows it after the given
-    ' framing and no port were saved, and no message box answered yet; the boxes get OK unless the test sets Reply.
-    Friend Sub Run(ByVal test As Action(Of Form1), Optional ByVal bps As UShort = 2400, Optional ByVal length As UShort = 7, Optional ByVal parity As Integer = 2)
+    ' framing and port were saved and read back from disk, and no message box answered yet; the boxes get OK unless the test sets Reply.
+    Friend Sub Run(ByVal test As Action(Of Form1), Optional ByVal bps As UShort = 2400, Optional ByVal length As UShort = 7, Optional ByVal parity As Integer = 2, Optional ByVal port As String = "")
         With WindowsApplication1.My.MySettings.Default
-            .Port = ""
+            .Port = port
             .BPS = bps
             .Length = length
             .Parity = parity
             .Save()
+            .Reload()
         End With
         Dim failure As Runtime.ExceptionServices.ExceptionDispatchInfo = Nothing
         Dim done As New ManualResetEventSlim()
