@@ -11,12 +11,17 @@ Public Class FunctionTests
         Return form.TabControl1.TabPages.Cast(Of TabPage)().SelectMany(Function(page) page.Controls.OfType(Of ComboBox)()).ToArray()
     End Function
 
+    ' The value chosen in every combo.
+    Private Shared Function Selected(ByVal form As Form1) As Integer()
+        Return Combos(form).Select(Function(combo) combo.SelectedIndex).ToArray()
+    End Function
+
     ' Moves every combo to its next value and returns the values chosen.
     Private Shared Function Advance(ByVal form As Form1) As Integer()
         For Each combo In Combos(form)
             combo.SelectedIndex = (combo.SelectedIndex + 1) Mod combo.Items.Count
         Next
-        Return Combos(form).Select(Function(combo) combo.SelectedIndex).ToArray()
+        Return Selected(form)
     End Function
 
     <Fact>
@@ -49,7 +54,7 @@ Public Class FunctionTests
                 form.Button_Change.PerformClick()
                 Assert.Equal({"Click 'OK' to change function.", "Successfully completed."}, Shown)
                 Start(form)
-                Assert.Equal(wanted, Combos(form).Select(Function(combo) combo.SelectedIndex))
+                Assert.Equal(wanted, Selected(form))
                 Assert.Equal(id, form.TextBox_ID.Text)
             End Sub)
     End Sub
@@ -58,13 +63,13 @@ Public Class FunctionTests
     Public Sub Change_CancelWritesNothing()
         Run(Sub(form)
                 Start(form)
-                Dim read = Combos(form).Select(Function(combo) combo.SelectedIndex).ToArray()
+                Dim read = Selected(form)
                 Advance(form)
                 Reply = DialogResult.Cancel
                 form.Button_Change.PerformClick()
                 Assert.Equal({"Click 'OK' to change function."}, Shown)
                 Start(form)
-                Assert.Equal(read, Combos(form).Select(Function(combo) combo.SelectedIndex))
+                Assert.Equal(read, Selected(form))
             End Sub)
     End Sub
 
@@ -72,13 +77,13 @@ Public Class FunctionTests
     Public Sub Undo_PutsBackValuesAndIdReadAtStart()
         Run(Sub(form)
                 Start(form)
-                Dim read = Combos(form).Select(Function(combo) combo.SelectedIndex).ToArray()
+                Dim read = Selected(form)
                 Dim id As String = form.TextBox_ID.Text
                 Advance(form)
                 form.TextBox_ID.Text = "OTHER"
                 form.Button_Undo.PerformClick()
                 Assert.Equal({"Click 'OK' to undo."}, Shown)
-                Assert.Equal(read, Combos(form).Select(Function(combo) combo.SelectedIndex))
+                Assert.Equal(read, Selected(form))
                 Assert.Equal(id, form.TextBox_ID.Text)
             End Sub)
     End Sub
