@@ -15,7 +15,7 @@ Public Class Form1
     Dim RecvLen As Short
     ''' <summary>
     ''' Set on the serial thread when RecvDat holds a full line. Cleared by StartCommand and by each
-    ''' reader once it has consumed the line.
+    ''' reader once it has consumed the line; the next line waits for that while the port is open.
     ''' </summary>
     Dim Recv_Flag As Boolean
     Dim ParityErr As Boolean = False
@@ -234,8 +234,7 @@ Public Class Form1
             End If
         End If
 
-        ' Every ProgressChanged value must stay within 0..100, the bar's default range, or setting
-        ' Value throws.
+        ' ProgressChanged holds every value within 0..100, the bar's default range.
         ProgressChanged(PROGRESS_MAX_START)
         ' RST, a 0.5 s pause, then ON. These go out before RsClose, because StartCommand writes
         ' only while the port is open.
@@ -278,6 +277,8 @@ Public Class Form1
         COM_ERR = RsOpen()
         If Not COM_ERR = OK Then
             ErrorMessage_Com()
+            StartRoutine_End()
+            Return
         End If
         ' --- Reserve Com Port Options ---'
         SaveMySettings()
@@ -288,8 +289,8 @@ Public Class Form1
         ' The ID is sent after RST and FAM, and no reply is checked. TextBox_ID caps it at 8
         ' characters.
         ID_Write()
-        ' Each function adds two progress steps (read and ACK) and the ID adds one. The bar stays
-        ' within 100 for up to 49 functions.
+        ' Each function adds two progress steps (read and ACK) and the ID adds one. Past 49
+        ' functions the bar stays full.
         COM_ERR = Fnc_write()
         Send_RST()
         RsClose()
@@ -418,8 +419,8 @@ Public Class Form1
         Dim i As Short
         Dim j As Short
 
-        ' The 10 ms tick handles only the latest completed line. Lines that complete between ticks
-        ' overwrite RecvDat and are never shown.
+        ' The 10 ms tick handles one completed line. A line that completes before it is handled
+        ' waits on the serial thread for the next tick.
         If Recv_Flag Then
 
             ' LFだったら捨てる．
@@ -568,8 +569,8 @@ Public Class Form1
         ' Runs on the serial port's worker thread, not the UI thread, so the polling loops below
         ' see Recv_Flag change while they spin. After a parity error, every chunk is dropped until
         ' StartCommand clears ParityErr. A line ends at a CR. RecvDat gets the carried NextDat
-        ' plus the text before the first CR in this chunk. Example: NextDat "ST,+00" and chunk
-        ' "12.34  g" CR LF give RecvDat "ST,+0012.34  g" and NextDat "".
+        ' plus the text before the first CR in this chunk, then each further line in turn. Example:
+        ' NextDat "ST,+00" and chunk "12.34  g" CR LF give RecvDat "ST,+0012.34  g" and NextDat "".
         Dim cr_index As Integer
         Dim reccvDat As String
 
@@ -596,17 +597,27 @@ Public Class Form1
                     '----------------------------------------------------
                     '             'クラスメンバーに文字列代入 
                     '----------------------------------------------------
-                    If ErrorToCR = False Then
-                        RecvDat = NextDat + Strings.Left(reccvDat, cr_index)
-                        ' RecvLen counts only this chunk's characters before the CR, not the
-                        ' carried NextDat.
-                        RecvLen = cr_index
-                        Recv_Flag = True  'データを受信した
-                    End If
-                    ' Only the first CR of a chunk completes a line. Text after it, even a whole
-                    ' second line, waits in NextDat until a later chunk brings another CR.
-                    NextDat = Strings.Right(reccvDat, Len(reccvDat) - cr_index - 1)
-                    ErrorToCR = False
+                    ' Each CR of the chunk completes a line, handed on in turn.
+                    Do
+                        ' A line waits until the reader has cleared Recv_Flag for the one before.
+                        Do While Recv_Flag And SerialPort1.IsOpen
+                            Threading.Thread.Sleep(1)
+                        Loop
+                        If ErrorToCR = False Then
+                            RecvDat = NextDat + Strings.Left(reccvDat, cr_index)
+                            ' RecvLen counts only this line's characters before the CR, not the
+                            ' carried NextDat.
+                            RecvLen = cr_index
+                            Recv_Flag = True  'データを受信した
+                        End If
+                        ErrorToCR = False
+                        ' The text after the CR, less the LF that follows it, holds the next line.
+                        NextDat = ""
+                        reccvDat = Strings.Right(reccvDat, Len(reccvDat) - cr_index - 1).TrimStart(ControlChars.Lf)
+                        cr_index = reccvDat.IndexOf(vbCr)
+                    Loop Until cr_index = -1
+                    ' Text after the last CR waits in NextDat until a later chunk brings another CR.
+                    NextDat = reccvDat
                 Else
                     NextDat = NextDat + reccvDat
                     ' SERIAL_TIMEOUT is reused here as a character count. More than 1000
@@ -649,13 +660,15 @@ Public Class Form1
         Dim parsedText As String
         Dim indexLoc As Integer
 
-        ' The port name is the text before the first space of an item "COMn  name". An item must
-        ' be selected.
-        parsedText = ComboBox_Com.SelectedItem.ToString
-        indexLoc = parsedText.IndexOf(" ")
+        ' The port name is the text before the first space of an item "COMn  name". With no item
+        ' selected (no port listed), the port name stays as it was.
+        If Not ComboBox_Com.SelectedItem Is Nothing Then
+            parsedText = ComboBox_Com.SelectedItem.ToString
+            indexLoc = parsedText.IndexOf(" ")
 
-        ' Setting of PortName
-        SerialPort1.PortName = parsedText.Substring(0, indexLoc)
+            ' Setting of PortName
+            SerialPort1.PortName = parsedText.Substring(0, indexLoc)
+        End If
 
         '通信速度を設定()
         SerialPort1.BaudRate = Bps_buff
@@ -678,7 +691,7 @@ Public Class Form1
         Length_buff = 7
         Parity_buff = 2
 
-        ' OptionSet needs a selected COM item, so ComPortCheck must run before this.
+        ' OptionSet takes the selected COM item, so ComPortCheck must run before this.
         OptionSet()
 
         ' These 2 s limits apply only to blocking Read and Write calls. The reply loops use their
@@ -1184,8 +1197,9 @@ Public Class Form1
         Me.Refresh()
     End Sub
     Private Sub ProgressChanged(ByVal flaction As Integer)
-        ' Value must be within 0..100, the default range, or this throws.
-        ProgressBar1.Value = flaction
+        ' Value must be within 0..100, the default range, or this throws. Steps past the count (long
+        ' tables) keep the bar full.
+        ProgressBar1.Value = Math.Min(flaction, ProgressBar1.Maximum)
         Label_Process.Text = "Processing... "
         Me.Refresh()
         ' Lets the form repaint during long serial sequences. Queued clicks also run here.

@@ -167,6 +167,40 @@ Public Class FunctionTests
             End Sub)
     End Sub
 
+    ' A table that comes in one chunk: each of its lines is read, none merged into the next.
+    <Fact>
+    Public Sub Start_ReadsATableThatArrivesInOneChunk()
+        Run(Sub(form)
+                form.ComboBox_Com.SelectedIndex = 1
+                Member(form, "RsOpen")
+                Dim table As New Thread(Sub()
+                                            Thread.Sleep(100)
+                                            CType(Member(form.SerialPort1, "received"), Text.StringBuilder).Append("0,A,One" & vbCrLf & "1,B,Two" & vbCrLf & "END" & vbCrLf)
+                                            Member(form, "DataReceived", form.SerialPort1, Activator.CreateInstance(GetType(IO.Ports.SerialDataReceivedEventArgs), BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {IO.Ports.SerialData.Chars}, Nothing))
+                                        End Sub)
+                table.Start()
+                Assert.Equal(0, CInt(Member(form, "CAT_Check")))
+                Assert.Equal({"0,A,One", "1,B,Two"}, CType(Member(form, "Cat_All"), String()).Take(CInt(Member(form, "Cat_Num"))))
+                Member(form, "RsClose")
+            End Sub)
+    End Sub
+
+    ' Tables longer than the bar counts, as though 95 steps were done before: reading and writing
+    ' end with the bar full.
+    <Fact>
+    Public Sub Progress_StopsFullPastItsCount()
+        Run(Sub(form)
+                Start(form)
+                Member(form, "RsOpen")
+                SetMember(form, "Progress", 95)
+                Assert.Equal(0, CInt(Member(form, "FNC_Check")))
+                SetMember(form, "Progress", 95)
+                Assert.Equal(0, CInt(Member(form, "Fnc_write")))
+                Assert.Equal(100, form.ProgressBar1.Value)
+                Member(form, "RsClose")
+            End Sub)
+    End Sub
+
     ' A reply whose header is not the query's is error 3, "Recieve Data Error!".
     <Fact>
     Public Sub Reply_WithWrongHeaderIsReceiveError()

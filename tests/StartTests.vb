@@ -13,6 +13,27 @@ Public Class StartTests
             End Sub, 9600, 8, 0, "COM2  Communications Port")
     End Sub
 
+    ' A machine with no serial port: the window opens with none listed, and Start asks for one.
+    <Fact>
+    Public Sub Start_WithNoPortListsNone()
+        Dim lines = CType(GetType(Form1).Assembly.GetType("System.IO.Ports.SerialPort").GetField("Lines", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), IDictionary)
+        Dim ports(lines.Count - 1) As DictionaryEntry
+        lines.CopyTo(ports, 0)
+        lines.Clear()
+        Try
+            Run(Sub(form)
+                    Assert.Empty(form.ComboBox_Com.Items)
+                    form.TabControl_Mode.SelectedIndex = 1
+                    form.Button_Start.PerformClick()
+                    Assert.Equal({"Can not Open!" & vbCr & "Please Check Setting of Com Port."}, Shown)
+                End Sub)
+        Finally
+            For Each port In ports
+                lines.Add(port.Key, port.Value)
+            Next
+        End Try
+    End Sub
+
     <Fact>
     Public Sub DropDown_RebuildsListAndSelectsFirst()
         Run(Sub(form)
