@@ -115,7 +115,7 @@ Public Class Form1
     Const ERROR_COMOPEN As Integer = 1
     Const ERROR_COMMUNICATE As Integer = 2
     Const ERROR_RXDATA As Integer = 3
-    Const ERROR_SRIALTIMEOUT As Integer = 4
+    Const ERROR_SERIALTIMEOUT As Integer = 4
     Const ERROR_WEIGHINGFORMAT As Integer = 5
 
     Const PROGRESS_MAX_START As Integer = 100
@@ -572,7 +572,7 @@ Public Class Form1
         ' plus the text before the first CR in this chunk, then each further line in turn. Example:
         ' NextDat "ST,+00" and chunk "12.34  g" CR LF give RecvDat "ST,+0012.34  g" and NextDat "".
         Dim cr_index As Integer
-        Dim reccvDat As String
+        Dim recvChunk As String
 
         '----------------------------------------------------
         ' データ受信イベント発生  Form Open後の変化点を検出する．
@@ -584,13 +584,13 @@ Public Class Form1
 
             If SerialPort1.BytesToRead > 0 Then
 
-                reccvDat = SerialPort1.ReadExisting()
-                cr_index = reccvDat.IndexOf(vbCr)
+                recvChunk = SerialPort1.ReadExisting()
+                cr_index = recvChunk.IndexOf(vbCr)
 
                 ' The trailing LF is cut before the tail is taken, so a CR LF ending leaves an
                 ' empty NextDat rather than a stray LF.
-                If Strings.Right(reccvDat, 1) = vbLf Then
-                    reccvDat = Strings.Left(reccvDat, Len(reccvDat) - 1)
+                If Strings.Right(recvChunk, 1) = vbLf Then
+                    recvChunk = Strings.Left(recvChunk, Len(recvChunk) - 1)
                 End If
 
                 If Not cr_index = -1 Then
@@ -604,7 +604,7 @@ Public Class Form1
                             Threading.Thread.Sleep(1)
                         Loop
                         If ErrorToCR = False Then
-                            RecvDat = NextDat + Strings.Left(reccvDat, cr_index)
+                            RecvDat = NextDat + Strings.Left(recvChunk, cr_index)
                             ' RecvLen counts only this line's characters before the CR, not the
                             ' carried NextDat.
                             RecvLen = cr_index
@@ -613,13 +613,13 @@ Public Class Form1
                         ErrorToCR = False
                         ' The text after the CR, less the LF that follows it, holds the next line.
                         NextDat = ""
-                        reccvDat = Strings.Right(reccvDat, Len(reccvDat) - cr_index - 1).TrimStart(ControlChars.Lf)
-                        cr_index = reccvDat.IndexOf(vbCr)
+                        recvChunk = Strings.Right(recvChunk, Len(recvChunk) - cr_index - 1).TrimStart(ControlChars.Lf)
+                        cr_index = recvChunk.IndexOf(vbCr)
                     Loop Until cr_index = -1
                     ' Text after the last CR waits in NextDat until a later chunk brings another CR.
-                    NextDat = reccvDat
+                    NextDat = recvChunk
                 Else
-                    NextDat = NextDat + reccvDat
+                    NextDat = NextDat + recvChunk
                     ' SERIAL_TIMEOUT is reused here as a character count. More than 1000
                     ' characters without a CR sets ErrorFlag.
                     If Len(NextDat) > SERIAL_TIMEOUT Then
@@ -802,8 +802,8 @@ Public Class Form1
         Dim i As Integer
         Dim j, k As Short
         Dim tmp() As String
-        Dim hoge() As String
-        Dim objWMIService, objFolder
+        Dim comNo() As String
+        Dim objWMIService, colItems
 
         Dim arPortName() As String = IO.Ports.SerialPort.GetPortNames()
         Dim objItem
@@ -811,22 +811,22 @@ Public Class Form1
         objWMIService = GetObject("winmgmts:\\.\root\cimv2")  ' get wmi service
         ' The query keeps only plug-and-play entries whose name contains "(COM", in the class
         ' given by this GUID.
-        objFolder = objWMIService.ExecQuery("Select * from Win32_PNPEntity Where (ClassGuid = '{4D36E978-E325-11CE-BFC1-08002BE10318}') and (Name like '%(COM%)')")
+        colItems = objWMIService.ExecQuery("Select * from Win32_PNPEntity Where (ClassGuid = '{4D36E978-E325-11CE-BFC1-08002BE10318}') and (Name like '%(COM%)')")
         ComboBox_Com.Items.Clear()
         DeviceID.Clear()
         j = 7 'Length Adjust
 
-        i = objFolder.Count
+        i = colItems.Count
 
         If Not i = 0 Then
-            For Each objItem In objFolder
+            For Each objItem In colItems
                 ' Items report names like "USB Serial Port (COM3)". tmp(0) is the text before
-                ' "(COM" and hoge(0) is the number, giving "COM3  USB Serial Port ".
+                ' "(COM" and comNo(0) is the number, giving "COM3  USB Serial Port ".
                 tmp = Split(objItem.Name, "(COM")   'split string
                 If Len(tmp(0)) > j Then j = Len(tmp(0))
-                hoge = Split(tmp(1), ")")
-                DeviceID.Add("COM" & hoge(0))
-                ComboBox_Com.Items.Add("COM" & hoge(0) & "  " & tmp(0))
+                comNo = Split(tmp(1), ")")
+                DeviceID.Add("COM" & comNo(0))
+                ComboBox_Com.Items.Add("COM" & comNo(0) & "  " & tmp(0))
             Next
         End If
 
@@ -841,13 +841,13 @@ Public Class Form1
         Dim i As Integer
         Dim j, k As Short
         Dim tmp() As String
-        Dim hoge() As String
-        Dim objWMIService, objFolder
+        Dim comNo() As String
+        Dim objWMIService, colItems
 
         Dim objItem
 
         objWMIService = GetObject("winmgmts:\\.\root\cimv2")  ' get wmi service
-        objFolder = objWMIService.ExecQuery("Select * from Win32_PNPEntity Where (ClassGuid = '{4D36E978-E325-11CE-BFC1-08002BE10318}') and (Name like '%(COM%)')")
+        colItems = objWMIService.ExecQuery("Select * from Win32_PNPEntity Where (ClassGuid = '{4D36E978-E325-11CE-BFC1-08002BE10318}') and (Name like '%(COM%)')")
 
         ' The list is rebuilt on every open, which drops the current selection. DropDownClosed
         ' selects the first entry again if none is chosen.
@@ -855,16 +855,16 @@ Public Class Form1
         DeviceID.Clear()
         j = 7 'Length Adjust
 
-        i = objFolder.Count
+        i = colItems.Count
 
         If Not i = 0 Then
-            For Each objItem In objFolder
+            For Each objItem In colItems
                 tmp = Split(objItem.Name, "(COM")   'split string
                 If Len(tmp(0)) > j Then j = Len(tmp(0))
 
-                hoge = Split(tmp(1), ")")
-                DeviceID.Add("COM" & hoge(0))
-                ComboBox_Com.Items.Add("COM" & hoge(0) & "  " & tmp(0))
+                comNo = Split(tmp(1), ")")
+                DeviceID.Add("COM" & comNo(0))
+                ComboBox_Com.Items.Add("COM" & comNo(0) & "  " & tmp(0))
             Next
         End If
 
@@ -875,7 +875,7 @@ Public Class Form1
     End Sub
 
 
-    Private Sub _ComboBox_COM_DropDownClosed(sender As Object, e As EventArgs) Handles ComboBox_Com.DropDownClosed
+    Private Sub ComboBox_COM_DropDownClosed(sender As Object, e As EventArgs) Handles ComboBox_Com.DropDownClosed
         If ComboBox_Com.SelectedIndex = -1 And Not ComboBox_Com.Items.Count = 0 Then
             ComboBox_Com.SelectedIndex = 0
         End If
@@ -1196,10 +1196,10 @@ Public Class Form1
         Label_Process.Text = "0%"
         Me.Refresh()
     End Sub
-    Private Sub ProgressChanged(ByVal flaction As Integer)
+    Private Sub ProgressChanged(ByVal percent As Integer)
         ' Value must be within 0..100, the default range, or this throws. Steps past the count (long
         ' tables) keep the bar full.
-        ProgressBar1.Value = Math.Min(flaction, ProgressBar1.Maximum)
+        ProgressBar1.Value = Math.Min(percent, ProgressBar1.Maximum)
         Label_Process.Text = "Processing... "
         Me.Refresh()
         ' Lets the form repaint during long serial sequences. Queued clicks also run here.
@@ -2048,8 +2048,8 @@ Public Class Form1
 
     Private Function Fnc_write()
         Dim i As Integer
-        Dim hoge As Integer
-        Dim int_buf As Integer
+        Dim COM_ERR As Integer
+        Dim eep_err As Integer
         Dim byteBuf() As Byte
         Dim Eep_Ret As Short
 
@@ -2057,10 +2057,10 @@ Public Class Form1
             ' Read-modify-write for each function. The current 16-bit word is re-read before every
             ' write, so two functions sharing one address (one low byte, one high byte) keep each
             ' other's value.
-            int_buf = EEP_Check(Fnc_Adrs(i))
+            eep_err = EEP_Check(Fnc_Adrs(i))
 
-            If Not int_buf = 0 Then
-                Return int_buf
+            If Not eep_err = 0 Then
+                Return eep_err
             End If
 
             ' BitConverter uses machine byte order. On little-endian Windows byteBuf(0) is the low
@@ -2097,8 +2097,8 @@ Public Class Form1
                         Return 3 'Comm Error
                     End If
                 End If
-                hoge = timeout_comp(SERIAL_TIMEOUT)
-                If Not hoge = 0 Then
+                COM_ERR = timeout_comp(SERIAL_TIMEOUT)
+                If Not COM_ERR = 0 Then
                     sw.Stop()
                     Return 4
                     'Serial Timeout Error
