@@ -108,8 +108,7 @@ Public Class Form1
     Const SERIAL_FUNCTION As Integer = 5000
 
     ''' <summary>
-    ''' These codes are the cases of Error_Disp. Functions return them as plain numbers too (1, 2,
-    ''' 3, 4).
+    ''' These codes are the cases of Error_Disp.
     ''' </summary>
     Const OK As Integer = 0
     Const ERROR_COMOPEN As Integer = 1
@@ -440,7 +439,7 @@ Public Class Form1
                 ' Weighing_Format_Check and Stable_Check re-read RecvDat, so RecvDat must not be
                 ' changed between these calls.
                 Select Case Weighing_Format_Check()
-                    Case 0
+                    Case OK
                         Weighing_Check()
                         Stable_Check()
                     Case 1
@@ -449,7 +448,7 @@ Public Class Form1
                     Case 2
                         Label_Weighing.Text = "     -E      "
                         Label_ST.Text = ""
-                    Case 5
+                    Case ERROR_WEIGHINGFORMAT
                         ' The timer is stopped before the message box. A modal box keeps pumping
                         ' messages, so ticks would otherwise go on handling the same line.
                         Timer_Monitor.Stop()    'Stop Command 20130218
@@ -532,12 +531,11 @@ Public Class Form1
                 ' the first command.
                 SerialPort1.DiscardInBuffer()
             Catch
-                ' 1 is ERROR_COMOPEN.
-                Return 1  'COMPORT OPEN ERROR
+                Return ERROR_COMOPEN
             End Try
         End If
 
-        Return 0    'ACCEPTABLE
+        Return OK
     End Function
 
     ' --- Rs232c Close'---
@@ -689,7 +687,7 @@ Public Class Form1
         'Initial Value of COM Port Option
         Bps_buff = 2400
         Length_buff = 7
-        Parity_buff = 2
+        Parity_buff = Parity.Even
 
         ' OptionSet takes the selected COM item, so ComPortCheck must run before this.
         OptionSet()
@@ -706,9 +704,8 @@ Public Class Form1
         ' setting adds 1 progress step and every try adds 1, so a full miss reaches 72 of 100.
         Dim baudBuf() As Integer = {2400, 600, 1200, 4800, 9600, 19200}
         Dim lengthBuf() As Integer = {7, 7, 8}
-        ' Paired by index with lengthBuf: 7/even, 7/odd, 8/none. The codes are the Parity enum
-        ' values (0 None, 1 Odd, 2 Even).
-        Dim parityBuf() As Integer = {2, 1, 0}
+        ' Paired by index with lengthBuf: 7/even, 7/odd, 8/none.
+        Dim parityBuf() As Integer = {Parity.Even, Parity.Odd, Parity.None}
 
         Dim i As Integer, j As Integer
         Dim COM_ERR As Integer
@@ -757,7 +754,7 @@ Public Class Form1
                                 sw.Stop()
                                 Auto_Apply()
                                 ProgressChanged(100)
-                                Return 0
+                                Return OK
                             End If
 
                             ' A wrong reply closes the port, but the try still waits out
@@ -782,15 +779,15 @@ Public Class Form1
 
         Recv_Flag = False
 
-        ' When nothing answers, the defaults are restored and saved, and the function returns 2
-        ' (ERROR_COMMUNICATE).
+        ' When nothing answers, the defaults are restored and saved, and the function returns
+        ' ERROR_COMMUNICATE.
         Bps_buff = 2400
         Length_buff = 7
-        Parity_buff = 2
+        Parity_buff = Parity.Even
 
         Auto_Apply()
 
-        Return 2
+        Return ERROR_COMMUNICATE
 
     End Function
 
@@ -1087,17 +1084,17 @@ Public Class Form1
     Private Sub PARITY_EVEN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PARITY_EVEN.Click
         Parity_Check_Reset()
         PARITY_EVEN.Checked = True
-        Parity_buff = 2
+        Parity_buff = Parity.Even
     End Sub
     Private Sub PARITY_ODD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PARITY_ODD.Click
         Parity_Check_Reset()
         PARITY_ODD.Checked = True
-        Parity_buff = 1
+        Parity_buff = Parity.Odd
     End Sub
     Private Sub PARITY_NONE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PARITY_NONE.Click
         Parity_Check_Reset()
         PARITY_NONE.Checked = True
-        Parity_buff = 0
+        Parity_buff = Parity.None
     End Sub
 
 #End Region
@@ -1152,13 +1149,13 @@ Public Class Form1
     End Sub
     Private Sub Auto_Parity_Apply()
         Select Case Parity_buff
-            Case 2
+            Case Parity.Even
                 Parity_Check_Reset()
                 PARITY_EVEN.Checked = True
-            Case 1
+            Case Parity.Odd
                 Parity_Check_Reset()
                 PARITY_ODD.Checked = True
-            Case 0
+            Case Parity.None
                 Parity_Check_Reset()
                 PARITY_NONE.Checked = True
         End Select
@@ -1262,18 +1259,18 @@ Public Class Form1
 
     Private Sub Error_Disp(ByVal error_code As Integer)
 
-        ' Code 0 shows nothing.
+        ' OK shows nothing.
         Select Case error_code
-            Case 0  'ACCEPABLE
-            Case 1  'COMPORT OPEN ERROR
+            Case OK
+            Case ERROR_COMOPEN
                 ErrorMessage_Com()
-            Case 2  'COMMUNICATE ERROR
+            Case ERROR_COMMUNICATE
                 ErrorMessage_Connect()
-            Case 3  'RX CHARACTOR ERROR
+            Case ERROR_RXDATA
                 ErrorMessage_Rx()
-            Case 4  'TIMEOUT ERROR
+            Case ERROR_SERIALTIMEOUT
                 ErrorMessage_Timeout()
-            Case 5
+            Case ERROR_WEIGHINGFORMAT
                 ErrorMessage_WeighingFormat()
 
         End Select
@@ -1420,8 +1417,8 @@ Public Class Form1
                 Return 2
         End Select
 
-        ' Return 0 means a weight line with a known header. 1 and 2 are positive and negative
-        ' overload. 5 is an unknown format and makes the monitor stop.
+        ' OK means a weight line with a known header. 1 and 2 are positive and negative overload.
+        ' ERROR_WEIGHINGFORMAT is an unknown format and makes the monitor stop.
         subBufCom = strBufData.Substring(0, 3)
 
         Select Case subBufCom
@@ -1430,10 +1427,10 @@ Public Class Form1
             Case "WT "
             Case "US "
             Case Else
-                Return 5
+                Return ERROR_WEIGHINGFORMAT
         End Select
 
-        Return 0
+        Return OK
 
     End Function
 
@@ -1538,14 +1535,14 @@ Public Class Form1
                     Response = Response.Substring(3)
                     Label_TN.Text = Response
                     Exit Do
-                Else 'COMMUNICATE ERROR
-                    Return 3
+                Else
+                    Return ERROR_RXDATA
                 End If
 
             End If
             COM_ERR = timeout_comp(SERIAL_TIMEOUT)
             If COM_ERR > 0 Then
-                Return 4    'Serial Timeout Error
+                Return ERROR_SERIALTIMEOUT
             End If
         Loop
 
@@ -1576,14 +1573,14 @@ Public Class Form1
                     Response = Response.Substring(3)
                     Label_SN.Text = Response
                     Exit Do
-                Else 'COMMUNICATE ERROR
-                    Return 3
+                Else
+                    Return ERROR_RXDATA
                 End If
 
             End If
             COM_ERR = timeout_comp(SERIAL_TIMEOUT)
             If COM_ERR > 0 Then
-                Return 4    'Serial Timeout Error
+                Return ERROR_SERIALTIMEOUT
             End If
         Loop
 
@@ -1615,14 +1612,14 @@ Public Class Form1
                     ID_Buf = Response.Substring(3)
                     TextBox_ID.Text = ID_Buf
                     Exit Do
-                Else 'COMMUNICATE ERROR
-                    Return 3
+                Else
+                    Return ERROR_RXDATA
                 End If
 
             End If
             COM_ERR = timeout_comp(SERIAL_TIMEOUT)
             If COM_ERR > 0 Then
-                Return 4    'Serial Timeout Error
+                Return ERROR_SERIALTIMEOUT
             End If
         Loop
 
@@ -1654,14 +1651,14 @@ Public Class Form1
                     Response = Response.Substring(3)
                     TextBox_Date.Text = Response
                     Exit Do
-                Else 'COMMUNICATE ERROR
-                    Return 3
+                Else
+                    Return ERROR_RXDATA
                 End If
 
             End If
             COM_ERR = timeout_comp(SERIAL_TIMEOUT)
             If COM_ERR > 0 Then
-                Return 4    'Serial Timeout Error
+                Return ERROR_SERIALTIMEOUT
             End If
         Loop
 
@@ -1699,19 +1696,19 @@ Public Class Form1
                     ElseIf Response = "02" Then
                         RadioButton_DMY.Checked = True
                     Else
-                        Return 3 'COMMUNICATE ERROR
+                        Return ERROR_RXDATA
                     End If
 
                     Exit Do
 
                 Else
-                    Return 3 'COMMUNICATE ERROR
+                    Return ERROR_RXDATA
                 End If
 
             End If
             COM_ERR = timeout_comp(SERIAL_TIMEOUT)
             If COM_ERR > 0 Then
-                Return 4    'Serial Timeout Error
+                Return ERROR_SERIALTIMEOUT
             End If
         Loop
 
@@ -1743,14 +1740,14 @@ Public Class Form1
                     Response = Response.Substring(3)
                     TextBox_Time.Text = Response
                     Exit Do
-                Else 'COMMUNICATE ERROR
-                    Return 3
+                Else
+                    Return ERROR_RXDATA
                 End If
 
             End If
             COM_ERR = timeout_comp(SERIAL_TIMEOUT)
             If COM_ERR > 0 Then
-                Return 4    'Serial Timeout Error
+                Return ERROR_SERIALTIMEOUT
             End If
         Loop
 
@@ -1800,7 +1797,7 @@ Public Class Form1
             Else
                 COM_ERR = timeout_comp(SERIAL_FUNCTION)
                 If COM_ERR > 0 Then
-                    Return 4    'Serial Timeout Error
+                    Return ERROR_SERIALTIMEOUT
                 End If
             End If
 
@@ -1851,7 +1848,7 @@ Public Class Form1
                 COM_ERR = timeout_comp(SERIAL_FUNCTION)
 
                 If COM_ERR > 0 Then
-                    Return 4    'Serial Timeout Error
+                    Return ERROR_SERIALTIMEOUT
                 End If
             End If
 
@@ -2059,7 +2056,7 @@ Public Class Form1
             ' other's value.
             eep_err = EEP_Check(Fnc_Adrs(i))
 
-            If Not eep_err = 0 Then
+            If Not eep_err = OK Then
                 Return eep_err
             End If
 
@@ -2094,14 +2091,13 @@ Public Class Form1
                         ProgressChanged((Progress * 100) / PROGRESS_MAX_CHANGE)
                         Exit Do
                     Else
-                        Return 3 'Comm Error
+                        Return ERROR_RXDATA
                     End If
                 End If
                 COM_ERR = timeout_comp(SERIAL_TIMEOUT)
-                If Not COM_ERR = 0 Then
+                If Not COM_ERR = OK Then
                     sw.Stop()
-                    Return 4
-                    'Serial Timeout Error
+                    Return ERROR_SERIALTIMEOUT
                 End If
             Loop
             sw.Stop()
@@ -2136,14 +2132,14 @@ Public Class Form1
                     Response = Response.Substring(8)
                     EEP_Val = Short.Parse(Response)
                     Exit Do
-                Else 'COMMUNICATE ERROR
-                    Return 3
+                Else
+                    Return ERROR_RXDATA
                 End If
 
             End If
             COM_ERR = timeout_comp(SERIAL_TIMEOUT)
             If COM_ERR > 0 Then
-                Return 4 'Serial Timeout Error
+                Return ERROR_SERIALTIMEOUT
             End If
         Loop
 
