@@ -156,10 +156,8 @@ Public Class Form1
     ' --- Start Button'---
     Private Sub Button_Start_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Start.Click
         Dim COM_ERR As Integer
-        Dim ParaErr As Integer
 
         'RS232C SETTINGS
-        ParaErr = 0
         ' Disables every function control and the mode tab first. Progress pumps DoEvents during
         ' the exchange, and a second click could otherwise start another sequence.
         StartRoutine_Start()    'Stop Command 20130218
@@ -337,10 +335,8 @@ Public Class Form1
 
     Private Sub Button_Wstart_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button_Wstart.Click
         Dim COM_ERR As Integer
-        Dim ParaErr As Integer
 
         'RS232C SETTINGS
-        ParaErr = 0
         If ComboBox_Com.Text = "" Then
             ErrorMessage_Com()
         Else
@@ -416,7 +412,6 @@ Public Class Form1
     Private Sub Timer_Monitor_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer_Monitor.Tick
 
         Dim i As Short
-        Dim j As Short
 
         ' The 10 ms tick handles one completed line. A line that completes before it is handled
         ' waits on the serial thread for the next tick.
@@ -707,14 +702,10 @@ Public Class Form1
         ' Paired by index with lengthBuf: 7/even, 7/odd, 8/none.
         Dim parityBuf() As Integer = {Parity.Even, Parity.Odd, Parity.None}
 
-        Dim i As Integer, j As Integer
+        Dim i As Integer
         Dim COM_ERR As Integer
         Dim RESPONSE As String
-        Dim baudIndex As Integer, parityIndex As Integer, lengthIndex As Integer
-
-        baudIndex = 0
-        lengthIndex = 0
-        parityIndex = 0
+        Dim baudIndex As Integer, lengthIndex As Integer
 
         For baudIndex = 0 To 5
             Bps_buff = baudBuf(baudIndex)
@@ -797,12 +788,10 @@ Public Class Form1
 
     Private Sub ComPortCheck()
         Dim i As Integer
-        Dim j, k As Short
+        Dim j As Short
         Dim tmp() As String
         Dim comNo() As String
         Dim objWMIService, colItems
-
-        Dim arPortName() As String = IO.Ports.SerialPort.GetPortNames()
         Dim objItem
 
         objWMIService = GetObject("winmgmts:\\.\root\cimv2")  ' get wmi service
@@ -836,7 +825,7 @@ Public Class Form1
 
     Private Sub ComboBox_COM_DropDown(sender As Object, e As System.EventArgs) Handles ComboBox_Com.DropDown
         Dim i As Integer
-        Dim j, k As Short
+        Dim j As Short
         Dim tmp() As String
         Dim comNo() As String
         Dim objWMIService, colItems
@@ -867,7 +856,7 @@ Public Class Form1
 
         ' The width follows the longest name, with 7 characters as the minimum. A 20-character
         ' name gives (20+5)*10 = 250 px.
-        ComboBox_Com.DropDownWidth = (CInt(j) + 5) * 10
+        ComboBox_Com.DropDownWidth = (j + 5) * 10
 
     End Sub
 
@@ -1219,41 +1208,32 @@ Public Class Form1
 #Region " Error Message "
 
     Private Sub CompletedMessage()
-        Dim result As MsgBoxResult
-
         'エラーMsg'---
-        result = MsgBox("Successfully completed.", MsgBoxStyle.OkOnly)
+        MsgBox("Successfully completed.", MsgBoxStyle.OkOnly)
 
     End Sub
     Private Sub ErrorMessage_Com()
-        Dim result As MsgBoxResult
-
         'エラーMsg'---
-        result = MsgBox("Can not Open!" & Chr(13) & "Please Check Setting of Com Port.", MsgBoxStyle.Critical)
+        MsgBox("Can not Open!" & Chr(13) & "Please Check Setting of Com Port.", MsgBoxStyle.Critical)
     End Sub
     Private Sub ErrorMessage_Connect()
-        Dim result As MsgBoxResult
-
         'エラーMsg'---
-        result = MsgBox("Communication Error!  ", MsgBoxStyle.Critical)
+        MsgBox("Communication Error!  ", MsgBoxStyle.Critical)
     End Sub
     Private Sub ErrorMessage_Rx()
-        Dim result As MsgBoxResult
         'エラーMsg'---
-        result = MsgBox("Recieve Data Error!  ", MsgBoxStyle.Critical)
+        MsgBox("Recieve Data Error!  ", MsgBoxStyle.Critical)
 
     End Sub
     Private Sub ErrorMessage_Timeout()
-        Dim result As MsgBoxResult
         'エラーMsg'---
-        result = MsgBox("Serial Port Read Timed Out!  ", MsgBoxStyle.Critical)
+        MsgBox("Serial Port Read Timed Out!  ", MsgBoxStyle.Critical)
 
     End Sub
 
     Private Sub ErrorMessage_WeighingFormat()
-        Dim result As MsgBoxResult
         'エラーMsg'---
-        result = MsgBox("Weighing Format Error!  ", MsgBoxStyle.Critical)
+        MsgBox("Weighing Format Error!  ", MsgBoxStyle.Critical)
 
     End Sub
 
@@ -1333,7 +1313,6 @@ Public Class Form1
         Dim subBufIndex As String
         Dim subBufCom As String
         Dim subBufData As String
-        Dim strBufData As String
 
         'CRだったら捨てる．
         'dev/ttyS0などから直結の場合、送信要求ごとにCRが付く場合がある．
@@ -1399,7 +1378,6 @@ Public Class Form1
     End Function
 
     Private Function Weighing_Format_Check() As Integer
-        Dim subBufData As String
         Dim subBufCom As String
         Dim strBufData As String
 
@@ -1495,7 +1473,6 @@ Public Class Form1
     End Function
     Private Sub Stable_Check()
 
-        Dim sBuf As String
         Dim subBufCom As String
         Dim strBufData As String
 
