@@ -2072,7 +2072,7 @@ Public Class Form1
                     End If
                 End If
                 COM_ERR = timeout_comp(SERIAL_TIMEOUT)
-                If Not COM_ERR = OK Then
+                If Not COM_ERR = 0 Then
                     sw.Stop()
                     Return ERROR_SERIALTIMEOUT
                 End If
